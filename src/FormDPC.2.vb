@@ -1,0 +1,4 @@
+Partial Public Class FormDPC
+    Inherits System.Windows.Forms.Form
+
+End Class
