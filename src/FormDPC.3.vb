@@ -219,7 +219,6 @@ Partial Public Class FormDPC
         '
         'MenuItem6
         '
-        Me.MenuItem6.Enabled = False
         Me.MenuItem6.Index = 2
         Me.MenuItem6.Text = "Tag Translation Utility"
         '
@@ -445,6 +444,7 @@ Partial Public Class FormDPC
         '
         'DGVoccur
         '
+        Me.DGVoccur.AllowUserToAddRows = False
         Me.DGVoccur.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.DisplayedCells
         Me.DGVoccur.AutoSizeRowsMode = System.Windows.Forms.DataGridViewAutoSizeRowsMode.DisplayedCells
         Me.DGVoccur.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
@@ -507,15 +507,7 @@ Partial Public Class FormDPC
         ' folder.
         rootdirectorystring = Environment.CurrentDirectory
         process_complete = False
-        ' These values are copied from the advanced options form once, at load, so they hold its
-        ' initial values until reassigned. Decimal-to-integer Convert rounds to the nearest even
-        ' number, and ToInt16 throws OverflowException above 32767.
-        interval_tolerance = Convert.ToInt16(FormAdvOptions.NumericUpDownTolerance.Value)
-        teleMAX = Convert.ToInt32(FormAdvOptions.MaxTelemPIUpDown.Value)
-        teleMIN = Convert.ToInt32(FormAdvOptions.MinTelemPIUpDown.Value)
-        MAXminutes = Convert.ToInt32(FormAdvOptions.MinutesSinceIDUpDown.Value)
-        ConfMinutes = Convert.ToInt32(FormAdvOptions.ConfidenceUpDown.Value)
-        PI_div_2 = Convert.ToInt32(FormAdvOptions.PI_div_2UpDown.Value)
+        ReadAdvOptions()
         surfileloaded = False
         taglistfileloaded = False
         Menu_Graphic.Enabled = False                'cannot view graph unless multiple chains
@@ -612,6 +604,18 @@ Partial Public Class FormDPC
         t_mult = -0.5
         t_add = 45
 
+    End Sub
+
+    Private Sub ReadAdvOptions()
+        ' These values are copied from the advanced options form at load and after each Advanced
+        ' Options dialog, so they hold its values until reassigned. Decimal-to-integer Convert
+        ' rounds to the nearest even number, and ToInt16 throws OverflowException above 32767.
+        interval_tolerance = Convert.ToInt16(FormAdvOptions.NumericUpDownTolerance.Value)
+        teleMAX = Convert.ToInt32(FormAdvOptions.MaxTelemPIUpDown.Value)
+        teleMIN = Convert.ToInt32(FormAdvOptions.MinTelemPIUpDown.Value)
+        MAXminutes = Convert.ToInt32(FormAdvOptions.MinutesSinceIDUpDown.Value)
+        ConfMinutes = Convert.ToInt32(FormAdvOptions.ConfidenceUpDown.Value)
+        PI_div_2 = Convert.ToInt32(FormAdvOptions.PI_div_2UpDown.Value)
     End Sub
 
 End Class

@@ -252,4 +252,36 @@ Partial Public Class FormDPC
 
     End Sub
 
+    'Reads one receiver's raw data file, one detection a line:
+    'date & time,frequency,interval[,extra_1[,extra_2]]
+    'The receiver is the file's name without its extension
+    Private Sub Load_RX_File(ByVal filename As String)
+        Dim data As String = ""
+        Dim rxline() As String
+
+        current_SUR_file = filename
+        currentRX = Path.GetFileNameWithoutExtension(filename)
+
+        ' A line that can't be read ends this file; the rows read before it stay.
+        Try
+            For Each data In File.ReadAllLines(filename)
+                If data.Trim() = "" Then Continue For
+                rxline = Split(data, ",")
+                occur_table.Rows.Add(" ", currentRX, CDate(rxline(0)), rxline(1), CUInt(rxline(2)), 0, "",
+                                     If(rxline.Length > 3, rxline(3), ""), If(rxline.Length > 4, rxline(4), ""), "", "")
+                DetCount += 1
+            Next data
+        Catch
+            MsgBox("Data errors: " + data)
+        End Try
+
+        surfileloaded = True
+        If taglistfileloaded Then
+            ButtonScan.Enabled = True
+        End If
+        LabelDetections.Text = DetCount
+        ShowOccurTable()
+
+    End Sub
+
 End Class

@@ -323,7 +323,7 @@ Partial Public Class FormDPC
             DGVoccur.DataSource = det_table
 
             '  make sure the lat, lon,Confidence extra-1 etc are not shoown
-            DGVoccur.Columns("ID").Visible = True
+            DGVoccur.Columns("id").Visible = True
 
             DGVoccur.Columns("Telemetry").Visible = False
 

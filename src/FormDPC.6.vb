@@ -310,9 +310,9 @@ Partial Public Class FormDPC
         ' positions stayed fixed while they were indexed by i.
         DGVoccur.DataSource = pi_row
 
-        DGVoccur.Columns("ID").Visible = True
+        DGVoccur.Columns("id").Visible = True
 
-        DGVoccur.Columns("telemetry").DefaultCellStyle.Format = "n1"
+        DGVoccur.Columns("Telemetry").DefaultCellStyle.Format = "n1"
 
 
         DGVoccur.Columns("Telemetry").Visible = True

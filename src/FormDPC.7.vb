@@ -235,9 +235,9 @@ Partial Public Class FormDPC
             ToolStripStatusLabel1.Text = "Filter Telemetry & Bare rcode"
             ToolStripProgressBar1.Value = 0
             Refresh()
-            ' The To bound is read once, before i is reset to 0, so the loop end is the filtered
-            ' row count taken above.
-            For i = 0 To i
+            ' Walks the view from its last row to its first, so a row that leaves the filtered
+            ' view does not move the rows still to come.
+            For i = i To 0 Step -1
                 ' count is not reset between the two scans. The bar moves once every 501 rows and
                 ' wraps to 0 past 99.
                 count += 1
@@ -259,9 +259,8 @@ Partial Public Class FormDPC
                 ' don't use confidence for bare rcode detections
                 If (j > teleMAX Or j < teleMIN) And (lastid <> "03.0") And (lastid <> "01.0") Then
                     ' Once Confidence is no longer 1, the row drops out of this filtered view at
-                    ' once, so the rows after it move down one index.
+                    ' once; only the rows after it move down one index.
                     sortview(i).Item("Confidence") = 0 ' telemetry or rcode has too small an interval
-                    i += 1 ' skip over telemetry
                 End If
             Next
         End If
@@ -365,8 +364,8 @@ Partial Public Class FormDPC
         End If
 
         ' view processed final data table
-        DGVoccur.Columns("ID").Visible = True
-        DGVoccur.Columns("telemetry").DefaultCellStyle.Format = "n1"
+        DGVoccur.Columns("id").Visible = True
+        DGVoccur.Columns("Telemetry").DefaultCellStyle.Format = "n1"
         DGVoccur.Columns("Telemetry").Visible = True
         DGVoccur.Columns("Units").Visible = True
         DGVoccur.Columns("extra_1").Visible = True
@@ -397,7 +396,7 @@ Partial Public Class FormDPC
         redo()
     End Sub
 
-    Private Sub AboutToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AboutToolStripMenuItem.Click
+    Private Sub AboutToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AboutToolStripMenuItem.Click, AboutMenuItem.Click
         Dim AboutDPC As About = New About()
         AboutDPC.Show()
     End Sub
@@ -420,8 +419,8 @@ Partial Public Class FormDPC
             Dim rowfilter As String = "id = '" & idname.Replace("'", "''") & "'"
             filterview.RowFilter = rowfilter
             DGVoccur.DataSource = filterview
-            DGVoccur.Columns("ID").Visible = True
-            DGVoccur.Columns("telemetry").DefaultCellStyle.Format = "n1"
+            DGVoccur.Columns("id").Visible = True
+            DGVoccur.Columns("Telemetry").DefaultCellStyle.Format = "n1"
             DGVoccur.Columns("Telemetry").Visible = True
             DGVoccur.Columns("Units").Visible = True
             DGVoccur.Columns("extra_1").Visible = True
@@ -449,8 +448,8 @@ Partial Public Class FormDPC
             filterview.Sort = "Date & Time"
             DGVoccur.DataSource = filterview
             filterview.RowFilter = ""
-            DGVoccur.Columns("ID").Visible = True
-            DGVoccur.Columns("telemetry").DefaultCellStyle.Format = "n1"
+            DGVoccur.Columns("id").Visible = True
+            DGVoccur.Columns("Telemetry").DefaultCellStyle.Format = "n1"
             DGVoccur.Columns("Telemetry").Visible = True
             DGVoccur.Columns("Units").Visible = True
             DGVoccur.Columns("extra_1").Visible = True

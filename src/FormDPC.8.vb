@@ -648,17 +648,7 @@ Partial Public Class FormDPC
 
             If DetCount > 0 Then
                 ButtonScan.Enabled = True
-                DGVoccur.DataSource = occur_table
-                ' Quoted slashes print a literal "/" whatever the culture's date separator is.
-                DGVoccur.Columns("Date & Time").DefaultCellStyle.Format = "MM'/'dd'/'yyyy HH:mm:ss"
-                DGVoccur.Columns("ID").Visible = False
-                DGVoccur.Columns("Telemetry").Visible = False
-                DGVoccur.Columns("Units").Visible = False
-                DGVoccur.Columns("extra_1").Visible = False
-                DGVoccur.Columns("extra_2").Visible = False
-                DGVoccur.Columns("lat").Visible = False
-                DGVoccur.Columns("lon").Visible = False
-                DGVoccur.Show()
+                ShowOccurTable()
                 Me.Refresh()
             End If
 
@@ -667,6 +657,21 @@ Partial Public Class FormDPC
             MsgBox("error reading file")
         End Try
 
+    End Sub
+
+    ' Shows occur_table in the detections grid, as both occurrence loaders leave it.
+    Private Sub ShowOccurTable()
+        DGVoccur.DataSource = occur_table
+        ' Quoted slashes print a literal "/" whatever the culture's date separator is.
+        DGVoccur.Columns("Date & Time").DefaultCellStyle.Format = "MM'/'dd'/'yyyy HH:mm:ss"
+        DGVoccur.Columns("id").Visible = False
+        DGVoccur.Columns("Telemetry").Visible = False
+        DGVoccur.Columns("Units").Visible = False
+        DGVoccur.Columns("extra_1").Visible = False
+        DGVoccur.Columns("extra_2").Visible = False
+        DGVoccur.Columns("lat").Visible = False
+        DGVoccur.Columns("lon").Visible = False
+        DGVoccur.Show()
     End Sub
 
     Private Sub FormDPCClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
@@ -703,5 +708,27 @@ Partial Public Class FormDPC
 
     End Sub
 
+    Private Sub MenuItemSetFolder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemSetFolder.Click
+        Dim FBD As New FolderBrowserDialog
+
+        FBD.SelectedPath = StudyPath
+        If FBD.ShowDialog() <> Windows.Forms.DialogResult.OK Then
+            Exit Sub
+        End If
+
+        ' Every later file dialog opens in this folder.
+        StudyPath = FBD.SelectedPath
+        LabelProjectFolder.Text = StudyPath
+
+    End Sub
+
+    Private Sub Menu_AdvOptions_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Menu_AdvOptions.Click
+        FormAdvOptions.ShowDialog()
+        ReadAdvOptions()
+    End Sub
+
+    Private Sub LaunchHelpMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LaunchHelpMenuItem.Click
+        MsgBox(File.ReadAllText(Path.Combine(Application.StartupPath, "Help.txt")), MsgBoxStyle.OkOnly, "Help")
+    End Sub
 
 End Class

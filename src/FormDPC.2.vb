@@ -1,4 +1,0 @@
-Partial Public Class FormDPC
-    Inherits System.Windows.Forms.Form
-
-End Class
