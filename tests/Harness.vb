@@ -1,0 +1,81 @@
+Imports System.Reflection
+
+' Drives the program's own default forms as its menus and buttons do: the handlers stay private
+' and are called by reflection.
+Module Harness
+    Private Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic
+
+    ' My.Forms of the program: the default instances that its forms read one another through.
+    Private Function DefaultForms() As Object
+        Return GetType(FormDPC).Assembly.GetType("ObroLin.My.MyProject").GetProperty("Forms", Flags).GetValue(Nothing)
+    End Function
+
+    ' A new default FormDPC (and FormAdvOptions), shown so that its Load event builds the tables.
+    Function NewMainForm() As FormDPC
+        Dim forms As Object = DefaultForms()
+        CloseMainForm()
+        Dim main As FormDPC = forms.GetType().GetProperty("FormDPC").GetValue(forms)
+        main.Show()
+        Return main
+    End Function
+
+    ' Disposes the default FormDPC, as the program does at its end.
+    Sub CloseMainForm()
+        Dim forms As Object = DefaultForms()
+        For Each name In {"FormDPC", "FormAdvOptions"}
+            forms.GetType().GetProperty(name).SetValue(forms, Nothing)
+        Next
+    End Sub
+
+    ' A private field, or a control of a form.
+    Function Member(target As Object, name As String) As Object
+        Dim field As FieldInfo = target.GetType().GetField(name, Flags)
+        If field IsNot Nothing Then Return field.GetValue(target)
+        Return target.GetType().GetProperty(name, Flags).GetValue(target)
+    End Function
+
+    Sub SetField(target As Object, name As String, value As Object)
+        target.GetType().GetField(name, Flags).SetValue(target, value)
+    End Sub
+
+    Function Run(target As Object, name As String, ParamArray args() As Object) As Object
+        Return target.GetType().GetMethod(name, Flags).Invoke(target, args)
+    End Function
+
+    ' Calls an event handler as a click on its menu item or button does.
+    Sub Click(target As Object, handler As String)
+        Run(target, handler, target, EventArgs.Empty)
+    End Sub
+
+    ' Runs action; each window that it opens modally is handed to answer, then closed. Returns
+    ' the windows' types and titles. The answer runs outside the timer's tick, so that a message
+    ' box that it opens is closed too.
+    Function CloseModals(action As Action, Optional answer As Action(Of Form) = Nothing) As List(Of String)
+        Dim seen As New List(Of String)
+        Dim handled As New HashSet(Of Form)
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick,
+            Sub()
+                For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                    If f.Modal AndAlso f.Visible AndAlso handled.Add(f) Then
+                        seen.Add(f.GetType().Name & ": " & f.Text)
+                        f.BeginInvoke(Sub()
+                                          If answer IsNot Nothing Then answer(f)
+                                          f.Close()
+                                      End Sub)
+                    End If
+                Next
+            End Sub
+        timer.Start()
+        Try
+            action()
+        Finally
+            timer.Dispose()
+        End Try
+        Return seen
+    End Function
+
+    Function Occurrence(rx As String, time As String, freq As String, interval As Integer) As Object()
+        Return {" ", rx, CDate(time), freq, interval, 0, "", "", "", "", ""}
+    End Function
+End Module
