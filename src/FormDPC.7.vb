@@ -462,4 +462,11 @@ Partial Public Class FormDPC
         End If
     End Sub
 
+    ' Mono raises CellDoubleClick for cells alone, so a double-click on the header row comes here.
+    Private Sub DGVtags_MouseDoubleClick(sender As Object, e As MouseEventArgs) Handles DGVtags.MouseDoubleClick
+        If DGVtags.HitTest(e.X, e.Y).Type = DataGridViewHitTestType.ColumnHeader Then
+            DVGtags_CellDoubleClick(sender, New DataGridViewCellEventArgs(-1, -1))
+        End If
+    End Sub
+
 End Class

@@ -78,6 +78,23 @@ Public Class ScanTests
     End Sub
 
     <Fact>
+    Public Sub DoubleClickOnATagShowsItsDetectionsAndOnTheHeaderAll()
+        Dim main As FormDPC = WithTags({"T1", "75", "700", "c", ""}, {"T2", "76", "700", "c", ""})
+        main.occur_table.Rows.Add(Occurrence("RX1", "12/01/2026 10:00:00", "75.0", 700))
+        main.occur_table.Rows.Add(Occurrence("RX1", "12/01/2026 10:10:00", "76.0", 700))
+        Click(main, "ButtonScan_Click")
+        Dim tags As DataGridView = Member(main, "DGVtags")
+        Dim shown As DataGridView = Member(main, "DGVoccur")
+
+        Run(main, "DVGtags_CellDoubleClick", tags, New DataGridViewCellEventArgs(0, 1))
+        Assert.Equal({"T2"}, CType(shown.DataSource, DataView).Cast(Of DataRowView).Select(Function(r) r("id")))
+
+        Dim header As Rectangle = tags.GetCellDisplayRectangle(0, -1, True)
+        Run(main, "DGVtags_MouseDoubleClick", tags, New MouseEventArgs(MouseButtons.Left, 2, header.X + 5, header.Y + 5, 0))
+        Assert.Equal(2, CType(shown.DataSource, DataView).Count)
+    End Sub
+
+    <Fact>
     Public Sub ConfidenceScanDropsTelemetryOutsideTheAdvancedOptionsWindow()
         Dim main As FormDPC = WithTags({"T1", "75", "700", "p", "200"})
         Dim opened = CloseModals(Sub() Click(main, "Menu_AdvOptions_Click"),
