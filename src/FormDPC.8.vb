@@ -711,7 +711,6 @@ Partial Public Class FormDPC
     Private Sub MenuItemSetFolder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemSetFolder.Click
         Dim FBD As New FolderBrowserDialog
 
-        FBD.SelectedPath = StudyPath
         If FBD.ShowDialog() <> Windows.Forms.DialogResult.OK Then
             Exit Sub
         End If
