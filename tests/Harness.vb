@@ -19,12 +19,15 @@ Module Harness
         Return main
     End Function
 
-    ' Disposes the default FormDPC, as the program does at its end.
+    ' Disposes the default FormDPC, as the program does at its end, and finalizes what is left
+    ' while the display is still there.
     Sub CloseMainForm()
         Dim forms As Object = DefaultForms()
         For Each name In {"FormDPC", "FormAdvOptions"}
             forms.GetType().GetProperty(name).SetValue(forms, Nothing)
         Next
+        GC.Collect()
+        GC.WaitForPendingFinalizers()
     End Sub
 
     ' A private field, or a control of a form.
@@ -49,7 +52,8 @@ Module Harness
 
     ' Runs action; each window that it opens modally is handed to answer, then closed. Returns
     ' the windows' types and titles. The answer runs outside the timer's tick, so that a message
-    ' box that it opens is closed too.
+    ' box that it opens is closed too. The windows are disposed here, since Mono's finalizer of an
+    ' undisposed form fails once the display is gone.
     Function CloseModals(action As Action, Optional answer As Action(Of Form) = Nothing) As List(Of String)
         Dim seen As New List(Of String)
         Dim handled As New HashSet(Of Form)
@@ -71,6 +75,9 @@ Module Harness
             action()
         Finally
             timer.Dispose()
+            For Each f In handled
+                f.Dispose()
+            Next
         End Try
         Return seen
     End Function
