@@ -20,8 +20,7 @@ Public Class DialogTests
 
     <Fact>
     Public Sub AddActiveDetAddsAnIdentifiedDetectionOfTheListedTag()
-        Dim main As FormDPC = NewMainForm()
-        main.tag_table.Rows.Add("T1", "75", "700", "c", "", 0)
+        Dim main As FormDPC = WithTags({"T1", "75", "700", "c", ""})
 
         AddActive(main, "T1")
 

@@ -12,8 +12,8 @@ Module Harness
 
     ' A new default FormDPC (and FormAdvOptions), shown so that its Load event builds the tables.
     Function NewMainForm() As FormDPC
-        Dim forms As Object = DefaultForms()
         CloseMainForm()
+        Dim forms As Object = DefaultForms()
         Dim main As FormDPC = forms.GetType().GetProperty("FormDPC").GetValue(forms)
         main.Show()
         Return main
@@ -29,6 +29,18 @@ Module Harness
         GC.Collect()
         GC.WaitForPendingFinalizers()
     End Sub
+
+    ' A new main form with a tag list as LoadTagList_Click leaves it: rows name, freq, interval,
+    ' type, fullscale.
+    Function WithTags(ParamArray tags()() As String) As FormDPC
+        Dim main As FormDPC = NewMainForm()
+        For Each tag In tags
+            main.tag_table.Rows.Add(tag(0), tag(1), tag(2), tag(3), tag(4), 0)
+        Next
+        SetField(main, "hasTelemetry", True)
+        SetField(main, "taglistfileloaded", True)
+        Return main
+    End Function
 
     ' A private field, or a control of a form.
     Function Member(target As Object, name As String) As Object

@@ -22,9 +22,7 @@ Public Class RawDataTests
 
     <Fact>
     Public Sub RawDataFileFillsTheOccurrencesThatScanIdentifies()
-        Dim main As FormDPC = NewMainForm()
-        main.tag_table.Rows.Add("T1", "75", "700", "c", "", 0)
-        SetField(main, "taglistfileloaded", True)
+        Dim main As FormDPC = WithTags({"T1", "75", "700", "c", ""})
         Dim file As String = RawFile("RX1.txt", "12/01/2026 10:00:00,75.0,700", "", "12/01/2026 10:01:00,75.0,701,a,b")
 
         Run(main, "Load_RX_File", file)

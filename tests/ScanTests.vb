@@ -7,17 +7,6 @@ Public Class ScanTests
         CloseMainForm()
     End Sub
 
-    ' A tag list as LoadTagList_Click leaves it: rows name, freq, interval, type, fullscale.
-    Private Shared Function WithTags(ParamArray tags()() As String) As FormDPC
-        Dim main As FormDPC = NewMainForm()
-        For Each tag In tags
-            main.tag_table.Rows.Add(tag(0), tag(1), tag(2), tag(3), tag(4), 0)
-        Next
-        SetField(main, "hasTelemetry", True)
-        SetField(main, "taglistfileloaded", True)
-        Return main
-    End Function
-
     <Fact>
     Public Sub ScanIdentifiesWithinTheIntervalToleranceAndSendsTheRestToUnknown()
         Dim main As FormDPC = WithTags({"T1", "75", "700", "c", ""})
