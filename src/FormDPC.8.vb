@@ -195,6 +195,7 @@ Partial Public Class FormDPC
         LMCfreqs_table.Clear()
         occur_table.Clear()
         det_table.Clear()
+        unk_table.Clear()
         DGVtags.DataSource = tag_table
         DGVoccur.DataSource = occur_table
 
@@ -240,6 +241,7 @@ Partial Public Class FormDPC
 
         occur_table.Clear()
         det_table.Clear()
+        unk_table.Clear()
         DGVtags.DataSource = tag_table
         DGVoccur.DataSource = occur_table
 

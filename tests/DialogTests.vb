@@ -40,4 +40,25 @@ Public Class DialogTests
         Assert.Equal(2, shown.Count)
         Assert.Equal(0, main.det_table.Rows.Count)
     End Sub
+
+    ' The context menu's Restart (Erases all tables), its confirmation answered with the button
+    ' named answer.
+    Private Shared Sub Restart(main As FormDPC, answer As String)
+        CloseModals(Sub() Click(main, "Menu_RedoItem_Click"),
+            Sub(box) box.Controls.OfType(Of Button).First(Function(b) b.Text = answer).PerformClick())
+    End Sub
+
+    <Fact>
+    Public Sub RestartClearsEveryTableUnknownsIncludedOnlyAfterOK()
+        Dim main As FormDPC = WithTags({"T1", "75", "700", "c", ""})
+        main.occur_table.Rows.Add(Occurrence("RX1", "12/01/2026 10:00:00", "75.0", 700))
+        main.occur_table.Rows.Add(Occurrence("RX1", "12/01/2026 10:10:00", "90.0", 700))
+        Click(main, "ButtonScan_Click")
+
+        Restart(main, "Cancel")
+        Assert.Equal({1, 2, 1, 1}, {main.tag_table.Rows.Count, main.occur_table.Rows.Count, main.det_table.Rows.Count, main.unk_table.Rows.Count})
+
+        Restart(main, "OK")
+        Assert.Equal({0, 0, 0, 0}, {main.tag_table.Rows.Count, main.occur_table.Rows.Count, main.det_table.Rows.Count, main.unk_table.Rows.Count})
+    End Sub
 End Class
