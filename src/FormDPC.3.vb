@@ -385,6 +385,7 @@ Partial Public Class FormDPC
         'DGVtags
         '
         Me.DGVtags.AllowUserToAddRows = False
+        Me.DGVtags.ReadOnly = True
         Me.DGVtags.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.DisplayedCells
         Me.DGVtags.AutoSizeRowsMode = System.Windows.Forms.DataGridViewAutoSizeRowsMode.DisplayedCells
         Me.DGVtags.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
