@@ -28,6 +28,14 @@ Partial Public Class FormDPC
         ToolStripProgressBar1.Value = 0
         Refresh()
         Cursor = Cursors.WaitCursor
+        ' IdCount and the tables are not cleared at the start of this method, so a second scan, or
+        ' one let in by the DoEvents below, would append to det_table and unk_table and add to the
+        ' count. Disabling scanning and loading here, whatever this scan finds, prevents that.
+        ButtonScan.Enabled = False
+        Load_Raw_Files.Enabled = False
+        Load_Tag_List.Enabled = False
+        MI_LoadOccur.Enabled = False
+        Menu_AdvOptions.Enabled = False
         ' Each occur_table row ends up in at most one place: a det_table row (identified or
         ' telemetry candidate), a unk_table row, or neither.
         For X = 0 To occur_table.Rows.Count - 1
@@ -290,7 +298,7 @@ Partial Public Class FormDPC
             ButtonScanTelemetry.Enabled = True
         End If
         ' Everything below runs only when at least one identified detection was found. Otherwise
-        ' the grids and buttons keep their previous state.
+        ' the grids and the other buttons keep their previous state.
         If total_UNK_flag = True Then
             If TelemCount = 0 Then
 
@@ -308,15 +316,6 @@ Partial Public Class FormDPC
             Menu_Graphic.Enabled = True
             MenuItemDisplayGraphic.Enabled = True
 
-
-
-            ' IdCount and the tables are not cleared at the start of this method, so a second scan
-            ' would append to det_table and unk_table and add to the count. Disabling scanning and
-            ' loading prevents that.
-            ButtonScan.Enabled = False
-            Load_Raw_Files.Enabled = False
-            Load_Tag_List.Enabled = False
-            Menu_AdvOptions.Enabled = False
 
             ' Each Columns("name") lookup returns Nothing if det_table lacks that column, and
             ' setting Visible then throws.

@@ -201,6 +201,7 @@ Partial Public Class FormDPC
 
         Menu_AdvOptions.Enabled = True
         Load_Raw_Files.Enabled = True
+        MI_LoadOccur.Enabled = True
         Load_Tag_List.Enabled = True
 
         LabelFileName.Text = ""
@@ -247,6 +248,7 @@ Partial Public Class FormDPC
 
         Menu_AdvOptions.Enabled = True
         Load_Raw_Files.Enabled = True
+        MI_LoadOccur.Enabled = True
 
         LabelFileName.Text = ""
         LabelDetections.Text = ""

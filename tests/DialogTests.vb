@@ -60,5 +60,6 @@ Public Class DialogTests
 
         Restart(main, "OK")
         Assert.Equal({0, 0, 0, 0}, {main.tag_table.Rows.Count, main.occur_table.Rows.Count, main.det_table.Rows.Count, main.unk_table.Rows.Count})
+        Assert.All({Member(main, "Load_Raw_Files"), Member(main, "Load_Tag_List"), Member(main, "MI_LoadOccur")}, Sub(item) Assert.True(item.Enabled))
     End Sub
 End Class

@@ -24,6 +24,23 @@ Public Class ScanTests
         Assert.Equal(1, main.tag_table.Rows(0)("Detections"))
     End Sub
 
+    <Fact>
+    Public Sub ScanTurnsScanningAndLoadingOffBeforeItsLoopWhateverItFinds()
+        Dim main As FormDPC = WithTags({"T1", "75", "700", "c", ""})
+        For interval As Integer = 0 To 10001
+            main.occur_table.Rows.Add(Occurrence("RX1", "12/01/2026 10:00:00", "90.0", interval))
+        Next
+        Dim scan As Button = Member(main, "ButtonScan")
+        scan.Enabled = True
+        ' A second click, waiting until the loop lets messages in past row 10000.
+        main.BeginInvoke(Sub() scan.PerformClick())
+
+        Click(main, "ButtonScan_Click")
+
+        Assert.Equal(10002, main.unk_table.Rows.Count)
+        Assert.All({scan, Member(main, "Load_Raw_Files"), Member(main, "Load_Tag_List"), Member(main, "MI_LoadOccur")}, Sub(item) Assert.False(item.Enabled))
+    End Sub
+
     <Theory>
     <InlineData("Menu_psi_Click", "Menu_degC_Click", 200.0, "PSI", 30.0, "degC")>
     <InlineData("Menu_feet_Click", "Menu_degF_Click", 461.4, "feet", 86.0, "degF")>
