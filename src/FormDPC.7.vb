@@ -108,10 +108,9 @@ Partial Public Class FormDPC
                             tag_table.Rows(i)("Detections") += 1
                             rec_tel = occur_table.Rows(rec).Item("Interval")
                             ' This splits the value into its low byte and upper part. For example,
-                            ' 773 gives offset 5 and telem 3. A value of 256 or less leaves telem
-                            ' at 0.
+                            ' 773 gives offset 5 and telem 3. A value below 256 leaves telem at 0.
                             rec_offset = rec_tel Mod 256
-                            If rec_tel > 256 Then
+                            If rec_tel >= 256 Then
                                 telem = (rec_tel - rec_offset) / 256
                             End If
                             ' The interval is rewritten here, before rec_interval is read below,
@@ -276,9 +275,9 @@ Partial Public Class FormDPC
 
         i = sortview.Count - 2
 
-        ' With i = Count - 2, sortview(i + 1) stays in range. The scan runs only when four or more
-        ' rows pass the filter.
-        If i >= 2 Then
+        ' With i = Count - 2, sortview(i + 1) stays in range. The scan runs when two or more rows
+        ' pass the filter.
+        If i >= 0 Then
             ToolStripStatusLabel1.Text = "Confidence Scan"
             ToolStripProgressBar1.Value = 0
             Refresh()

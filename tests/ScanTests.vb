@@ -117,6 +117,6 @@ Public Class ScanTests
         Click(main, "ButtonConfidence_Click")
 
         Dim confidence = main.det_table.Rows.Cast(Of DataRow).Select(Function(r) r("Interval") & "=" & r("Confidence"))
-        Assert.Equal({"700=2", "560=0", "570=0", "580=0", "590=0", "700=2"}, confidence)
+        Assert.Equal({"700=5", "560=0", "570=0", "580=0", "590=0", "700=5"}, confidence)
     End Sub
 End Class
