@@ -32,8 +32,6 @@ Partial Public Class FormDPC
             Return
         End If
 
-        sr = My.Computer.FileSystem.OpenTextFileReader(OpenFileName2)
-
         firstChar = ""
         tmpTagID = ""
         tmpPrefix = ""
@@ -55,7 +53,8 @@ Partial Public Class FormDPC
             sr.Close()
 
         Catch
-            sr.Close()
+            ' sr is Nothing here when no file was opened before.
+            If sr IsNot Nothing Then sr.Close()
             MsgBox(("error reading file"))
             Exit Sub
         End Try
@@ -242,9 +241,9 @@ Partial Public Class FormDPC
             LabelFileName.Text = Path.GetFileName(fn(current_file_index - 1))
             Me.Refresh()
 
+            Me.Cursor = Cursors.WaitCursor
             Load_RX_File(fn(current_file_index - 1))
 
-            Me.Cursor = Cursors.WaitCursor
             Me.Cursor = Cursors.Default
             current_file_index = current_file_index - 1
 

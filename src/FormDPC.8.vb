@@ -630,9 +630,8 @@ Partial Public Class FormDPC
 
         If (OpenFileName2 = "") Then Exit Sub
 
-        sr = My.Computer.FileSystem.OpenTextFileReader(OpenFileName2)
-
         Try
+            sr = My.Computer.FileSystem.OpenTextFileReader(OpenFileName2)
 
             While sr.EndOfStream = False
                 LineIn = sr.ReadLine
@@ -657,7 +656,8 @@ Partial Public Class FormDPC
             End If
 
         Catch
-            sr.Close()
+            ' sr is Nothing here when no file was opened before.
+            If sr IsNot Nothing Then sr.Close()
             MsgBox("error reading file")
         End Try
 

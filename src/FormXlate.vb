@@ -81,11 +81,6 @@ Public Class FormXlate
             MsgBox("select both Process and Translate files before proceeding")
             Exit Sub
         End If
-        ' Output goes to a temp file first, and it is copied to the chosen name only after at
-        ' least one translation and a confirmed save.
-        tempname = Path.GetTempFileName
-        NewFilestream = New System.IO.StreamWriter(tempname)
-
         Try
             RspcsStreamReader = My.Computer.FileSystem.OpenTextFileReader(XlateFile)
         Catch
@@ -100,6 +95,7 @@ Public Class FormXlate
             ' InStr returns 0 when there is no comma, and Nothing for an Integer is 0.
             If endpos = Nothing Then
                 MsgBox("No Translations")
+                RspcsStreamReader.Close()
                 Exit Sub
             End If
             ' The header gives the record type to match (first field) and the value the second
@@ -129,6 +125,7 @@ loopend:
             System.Windows.Forms.Application.DoEvents()
         Catch ex As Exception
             MsgBox("Xlate file error")
+            RspcsStreamReader.Close()
             Exit Sub
         End Try
 
@@ -144,6 +141,10 @@ loopend:
             MsgBox("Proc.File Error")
             Exit Sub
         End Try
+        ' Output goes to a temp file first, and it is copied to the chosen name only after at
+        ' least one translation and a confirmed save. It is deleted on every way out.
+        tempname = Path.GetTempFileName
+        NewFilestream = New System.IO.StreamWriter(tempname)
         Try
             count = 0
             Do
@@ -152,6 +153,13 @@ loopend:
                 ' ends the loop. Blank lines are dropped from the output.
                 If instring = "" Then GoTo lbl06 'blank line
                 startpos = 1
+                ' A field that this record lacks stays empty, not the previous record's value.
+                Idstr = ""
+                IDnum = ""
+                newline = ""
+                largeID = ""
+                Rxid = ""
+                remainder = ""
                 endpos = InStr(startpos, instring, ",")
                 If endpos <> Nothing Then
                     Idstr = Mid(instring, startpos, endpos - startpos)
@@ -224,12 +232,16 @@ lbl06:
 
         Catch
             MsgBox("File Error (2)")
+            ProcStreamReader.Close()
+            NewFilestream.close()
+            IO.File.Delete(tempname)
             Exit Sub
         End Try
         Me.Refresh()
         ' With no translations, the save dialog is not shown.
         If NumXlates2 = 0 Then
             MsgBox("No translations performed")
+            IO.File.Delete(tempname)
             Exit Sub
         End If
 
@@ -240,12 +252,15 @@ lbl06:
         SaveFile.FileName = ""
         SaveFile.InitialDirectory = FormDPC.StudyPath
         result = SaveFile.ShowDialog()
-        If result <> DialogResult.OK Then Return
         savefilename = SaveFile.FileName
-        If savefilename = "" Then Return
+        If result <> DialogResult.OK Or savefilename = "" Then
+            IO.File.Delete(tempname)
+            Return
+        End If
         If IO.File.Exists(tempname) Then
             ' True overwrites an existing file of that name.
             IO.File.Copy(tempname, savefilename, True)
+            IO.File.Delete(tempname)
         End If
 
         MsgBox("Process Complete")

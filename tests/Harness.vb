@@ -94,6 +94,12 @@ Module Harness
         Return seen
     End Function
 
+    ' Types path into a file dialog's File name box and presses its Open or Save button.
+    Sub Choose(dialog As Form, path As String)
+        dialog.Controls.OfType(Of ComboBox).First(Function(box) box.DropDownStyle = ComboBoxStyle.DropDown).Text = path
+        dialog.Controls.OfType(Of Button).First(Function(b) b.Text = "Open" Or b.Text = "Save").PerformClick()
+    End Sub
+
     Function Occurrence(rx As String, time As String, freq As String, interval As Integer) As Object()
         Return {" ", rx, CDate(time), freq, interval, 0, "", "", "", "", ""}
     End Function

@@ -50,4 +50,51 @@ Public Class RawDataTests
         Assert.Equal(1, main.occur_table.Rows.Count)
         Assert.Equal("1", Member(main, "LabelDetections").Text)
     End Sub
+
+    <Fact>
+    Public Sub TagListLoadsThroughItsDialogAndAFileThatCannotBeReadIsReported()
+        Dim main As FormDPC = NewMainForm()
+        Dim list As String = RawFile("tags.lst", "c,75,700,T1", "x,1,75,150.0", "z,RX1,45.1,-122.5")
+
+        CloseModals(Sub() Click(main, "LoadTagList_Click"), Sub(dialog) Choose(dialog, list))
+
+        Dim tag As DataRow = main.tag_table.Rows(0)
+        Assert.Equal({"T1", "75", "700", "c"}, {tag("Name"), tag("Freq"), tag("Interval"), tag("Type")})
+        Assert.Equal({1, 1}, {Member(main, "LMCfreqs_table").Rows.Count, main.RXloc_table.Rows.Count})
+
+        ' A file that is gone once chosen can't be read, as a locked one, by either loader.
+        For Each loader In {"LoadTagList_Click", "MI_LoadOccur_Click"}
+            Dim gone As String = RawFile("gone.txt", "c,76,700,T2")
+            Dim shown = CloseModals(Sub() Click(main, loader),
+                Sub(dialog)
+                    If Not dialog.Controls.OfType(Of ComboBox).Any() Then Return
+                    Choose(dialog, gone)
+                    File.Delete(gone)
+                End Sub)
+
+            Assert.Equal(2, shown.Count)
+        Next
+        Assert.Equal({1, 0}, {main.tag_table.Rows.Count, main.occur_table.Rows.Count})
+    End Sub
+
+    <Fact>
+    Public Sub TranslationRenamesTheMatchingRecordsAndKeepsEachRecordsOwnFields()
+        NewMainForm()
+        Dim processed As String = RawFile("proc.txt", "a,RX1,2026,C1,R,7,extra", "a,RX1,2026,C1,R,5", "b,RX1,2026,C1,Q,5")
+        Dim translation As String = RawFile("names.xt", "R,RX1", "5,NewA", "7,NewB")
+        Dim output As String = Path.Combine(folder, "out.txt")
+
+        Using xlate As New FormXlate
+            xlate.Show()
+            CloseModals(Sub() Click(xlate, "ProcFileBtn_Click"), Sub(dialog) Choose(dialog, processed))
+            CloseModals(Sub() Click(xlate, "XlateFileBtn_Click"), Sub(dialog) Choose(dialog, translation))
+            CloseModals(Sub() Click(xlate, "SaveBtn_Click"),
+                Sub(dialog)
+                    If dialog.Controls.OfType(Of ComboBox).Any() Then Choose(dialog, output)
+                End Sub)
+            Assert.Equal("2", Member(xlate, "NumXlateslbl").Text)
+        End Using
+
+        Assert.Equal({"a,NewB,2026,C1,R,7,extra", "a,NewA,2026,C1,R,5", "b,RX1,2026,C1,Q,5"}, File.ReadAllLines(output))
+    End Sub
 End Class
