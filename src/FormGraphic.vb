@@ -102,6 +102,7 @@ Public Class FormGraphic
                 cv.RowFilter = cvFilter
             Catch
                 MsgBox("Filter error, will process default value")
+                cvFilter = "Confidence > '1'"
                 cv.RowFilter = "Confidence > '1'"
             End Try
 
@@ -206,9 +207,12 @@ Public Class FormGraphic
             myfont.Dispose()
             mysolidbrush.Dispose()
             myformat.Dispose()
+            blackbr.Dispose()
 
             PictureBox1.Image = bm
-            ' Save As JPEG writes outbitmap, so it holds the last successful drawing.
+            ' Save As JPEG writes outbitmap, so it holds the last successful drawing. The one it
+            ' held before is no longer shown.
+            outbitmap.Dispose()
             outbitmap = bm
         Catch ex As Exception
             MessageBox.Show(ex.Message)
@@ -254,6 +258,8 @@ Public Class FormGraphic
             ' the first midnight line.
             formGraphics.FillRectangle(daybrush, New Rectangle(CInt(i + n * (1440 * ticksize)), first_bar_y, 1, 5 + 14 * (nt - 1)))
         Next n
+        blackbr.Dispose()
+        daybrush.Dispose()
 
     End Sub
     Private Sub Draw_Horiz_Lines(ByVal i As Integer, ByVal j As Integer, ByRef formGraphics As Graphics)
@@ -261,6 +267,7 @@ Public Class FormGraphic
 
 
         formGraphics.FillRectangle(horizbrush, New Rectangle(upp_left_x, upp_left_y + tagnamespacecntr, (first_bar_x - upp_left_x) + picturewidth, 1))
+        horizbrush.Dispose()
 
     End Sub
 
@@ -274,6 +281,9 @@ Public Class FormGraphic
         formGraphics.DrawString("Filter: " & cvFilter, myfont, blackbr, first_bar_x + picturewidth / 2 - 50, first_bar_y - 35, myformat)
 
         formGraphics.DrawString(ed.ToShortDateString, myfont, blackbr, first_bar_x + picturewidth - 30, first_bar_y - 35, myformat)
+        myfont.Dispose()
+        blackbr.Dispose()
+        myformat.Dispose()
 
     End Sub
 
@@ -286,6 +296,9 @@ Public Class FormGraphic
         Dim myformat As StringFormat = New StringFormat()
 
         formGraphics.DrawString(s, myfont, blackbr, upp_left_x, y, myformat)
+        myfont.Dispose()
+        blackbr.Dispose()
+        myformat.Dispose()
 
     End Sub
 
@@ -361,8 +374,9 @@ Public Class FormGraphic
    
     Private Sub FilterStringToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles FilterStringToolStripMenuItem.Click
         ' The new filter takes effect on the next redraw. A filter that fails to apply falls back
-        ' to the default there.
-        cvFilter = InputBox("Enter Filter String:", "Filter String", cvFilter)
+        ' to the default there. Cancel gives "", which keeps the filter in use.
+        Dim newFilter As String = InputBox("Enter Filter String:", "Filter String", cvFilter)
+        If newFilter <> "" Then cvFilter = newFilter
     End Sub
 
     

@@ -41,6 +41,32 @@ Public Class DialogTests
         Assert.Equal(0, main.det_table.Rows.Count)
     End Sub
 
+    ' Options -> Filter String, its box filled with text and closed with the button named answer.
+    Private Shared Sub FilterString(graphic As FormGraphic, text As String, answer As String)
+        CloseModals(Sub() Click(graphic, "FilterStringToolStripMenuItem_Click"),
+            Sub(box)
+                box.Controls.OfType(Of TextBox).First().Text = text
+                box.Controls.OfType(Of Button).First(Function(b) b.Text = answer).PerformClick()
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub GraphicDrawsTheDetectionsAndACancelledFilterKeepsTheOneInUse()
+        Dim main As FormDPC = WithTags({"T1", "75", "700", "c", ""})
+        main.occur_table.Rows.Add(Occurrence("RX1", "12/01/2026 10:00:00", "75.0", 700))
+        main.occur_table.Rows.Add(Occurrence("RX1", "12/02/2026 10:00:00", "75.0", 700))
+        Click(main, "ButtonScan_Click")
+
+        Using graphic As New FormGraphic
+            graphic.Show()
+            Assert.NotNull(Member(graphic, "PictureBox1").Image)
+
+            FilterString(graphic, "Confidence > '4'", "OK")
+            FilterString(graphic, "", "Cancel")
+            Assert.Equal("Confidence > '4'", Member(graphic, "cvFilter"))
+        End Using
+    End Sub
+
     ' The context menu's Restart (Erases all tables), its confirmation answered with the button
     ' named answer.
     Private Shared Sub Restart(main As FormDPC, answer As String)
