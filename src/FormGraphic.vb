@@ -103,7 +103,7 @@ Public Class FormGraphic
             Catch
                 MsgBox("Filter error, will process default value")
                 cvFilter = "Confidence > '1'"
-                cv.RowFilter = "Confidence > '1'"
+                cv.RowFilter = cvFilter
             End Try
 
             tot_events = cv.Count
