@@ -34,12 +34,12 @@ Partial Public Class FormDPC
         Dim i As Integer
 
         ' This branch needs at least one row in det_table. It rewrites the last row instead of
-        ' adding one, and it always ends at the final Return -1.
+        ' adding one, and it always ends at the final Return LOGERR.
         If freq = 3 And fr_flag = "2" Then
             ' add R suffix to ID
             i = det_table.Rows.Count - 1
             If det_table.Rows(i).Item("Frequency") <> "03.0" Then
-                Return -1
+                Return LOGERR
             End If
 
             ' The earlier 03.0 detection's interval becomes the high 16 bits and this record's
@@ -75,8 +75,8 @@ Partial Public Class FormDPC
                             ' Rows added here carry Confidence 2, a value the pair scan looks for.
                             ' RawCode is the interval as 8 hex digits, so 255 gives "000000FF",
                             ' and a negative interval throws OverflowException.
-                            det_table.Rows.Add(rec_ID, rec_receiver, rec_datetime, rec_frequency, rec_interval, 0, "", rec_extra_1, rec_extra_2, rec_lat, rec_lon, 2, RCxHEX)
-                            Return 2
+                            det_table.Rows.Add(rec_ID, rec_receiver, rec_datetime, rec_frequency, rec_interval, 0, "", rec_extra_1, rec_extra_2, rec_lat, rec_lon, RC_BARE, RCxHEX)
+                            Return RC_BARE
                         End If
                     Next
 
@@ -97,8 +97,8 @@ Partial Public Class FormDPC
                             rec_lon = occur_table.Rows(rec).Item("lon")
                             ' Confidence 4 matches neither confidence filter, so both scans leave
                             ' these rows at 4.
-                            det_table.Rows.Add(rec_ID, rec_receiver, rec_datetime, rec_frequency, rec_interval, 0, "", rec_extra_1, rec_extra_2, rec_lat, rec_lon, 4, "")
-                            Return 4
+                            det_table.Rows.Add(rec_ID, rec_receiver, rec_datetime, rec_frequency, rec_interval, 0, "", rec_extra_1, rec_extra_2, rec_lat, rec_lon, RC_CSUM, "")
+                            Return RC_CSUM
                         End If
                     Next
 
@@ -132,16 +132,16 @@ Partial Public Class FormDPC
                             rec_extra_2 = tag_table.Rows(i).Item("Name") & "_" & rec_offset
                             rec_lat = occur_table.Rows(rec).Item("lat")
                             rec_lon = occur_table.Rows(rec).Item("lon")
-                            det_table.Rows.Add(rec_ID, rec_receiver, rec_datetime, rec_frequency, rec_interval, telem, "", rec_extra_1, rec_extra_2, rec_lat, rec_lon, 4, "")
-                            Return 4
+                            det_table.Rows.Add(rec_ID, rec_receiver, rec_datetime, rec_frequency, rec_interval, telem, "", rec_extra_1, rec_extra_2, rec_lat, rec_lon, RC_CSUM, "")
+                            Return RC_CSUM
                         End If
                     Next
                 Case Else
-                    Return -1
+                    Return LOGERR
             End Select
         End If
 
-        Return -1 ' no rcodes detected
+        Return LOGERR ' no rcodes detected
 
     End Function
     '-------------------------------------------------------------------------
@@ -167,7 +167,7 @@ Partial Public Class FormDPC
                 occur_table.Rows(rec).Item("Interval") = z
             End If
             If (z < MIN_PI) Or (z > MAX_PI) Then
-                Return -1
+                Return LOGERR
             End If
 
             y = interval_tolerance + 1
@@ -206,10 +206,10 @@ Partial Public Class FormDPC
 
         Catch
             ' Any exception, such as a cell that can't be converted, counts as a rejection.
-            Return -1
+            Return LOGERR
 
         End Try
-        Return -1
+        Return LOGERR
     End Function
     '----------------------------------------------------
     Private Sub ButtonConfidence_Click(sender As Object, e As EventArgs) Handles ButtonConfidence.Click
@@ -227,7 +227,7 @@ Partial Public Class FormDPC
 
         Dim sortview As New DataView(det_table)
         sortview.Sort = "Receiver, ID, Date & Time"
-        sortview.RowFilter = "Confidence = '" & 1 & "'" ' raw detection confidence is low = 1
+        sortview.RowFilter = "Confidence = '" & ACT_TELEM & "'" ' raw detection confidence is low = 1
         i = sortview.Count - 1
         Dim j As Integer
         If i >= 0 Then
@@ -259,7 +259,7 @@ Partial Public Class FormDPC
                 If (j > teleMAX Or j < teleMIN) And (lastid <> "03.0") And (lastid <> "01.0") Then
                     ' Once Confidence is no longer 1, the row drops out of this filtered view at
                     ' once; only the rows after it move down one index.
-                    sortview(i).Item("Confidence") = 0 ' telemetry or rcode has too small an interval
+                    sortview(i).Item("Confidence") = ACT_TELEM_ERR ' telemetry or rcode has too small an interval
                 End If
             Next
         End If
@@ -270,7 +270,7 @@ Partial Public Class FormDPC
         sortview.Sort = "Receiver, ID, Date & Time"
         ' Values 3 and 5 written below stay inside this filter, so rows never leave the view
         ' during the scan and the i + 1 indexes keep pointing at the same rows.
-        sortview.RowFilter = "Confidence = '" & 2 & "' or Confidence = '" & 5 & "' or Confidence = '" & 3 & "'"
+        sortview.RowFilter = "Confidence = '" & ACT_X1 & "' or Confidence = '" & ACT_X2 & "' or Confidence = '" & RCBx2 & "'"
         DGVoccur.DataSource = sortview ' debug test bench
 
         i = sortview.Count - 2
@@ -320,13 +320,13 @@ Partial Public Class FormDPC
                             ' Bare rcode rows are raised to 3 only when RawCode also matches.
                             ' Otherwise they keep their current value.
                             If rcode1 = rcode2 Then
-                                sortview(i).Item("Confidence") = 3
-                                sortview(i + 1).Item("Confidence") = 3
+                                sortview(i).Item("Confidence") = RCBx2
+                                sortview(i + 1).Item("Confidence") = RCBx2
                             End If
                         Else
                             ' for frequency 2 thru 8 multiple ID's 
-                            sortview(i).Item("Confidence") = 5
-                            sortview(i + 1).Item("Confidence") = 5
+                            sortview(i).Item("Confidence") = ACT_X2
+                            sortview(i + 1).Item("Confidence") = ACT_X2
                         End If
                     End If
                 End If

@@ -584,7 +584,7 @@ Partial Public Class FormDPC
             For Each row In occur_table.Rows
                 SB = New System.Text.StringBuilder()
                 ' The leading blank field makes 11 fields per line, the count the loader indexes
-                ' (0 to TELE_SEARCH). The loader adds fields by position, so this order must match
+                ' (0 to 10). The loader adds fields by position, so this order must match
                 ' occur_table's column order.
                 SB.Append(" ,")
                 SB.Append(row("Receiver")).Append(",")
@@ -640,7 +640,7 @@ Partial Public Class FormDPC
                 ' Fields map to occur_table columns by position. A line with fewer than 11 fields
                 ' throws and jumps to the Catch, and rows added before it stay in the table. New
                 ' rows are added to those already loaded; the table is not cleared here.
-                occur_table.Rows.Add(SplitA(0), SplitA(1), SplitA(2), SplitA(3), SplitA(4), SplitA(5), SplitA(6), SplitA(7), SplitA(8), SplitA(9), SplitA(TELE_SEARCH))
+                occur_table.Rows.Add(SplitA(0), SplitA(1), SplitA(2), SplitA(3), SplitA(4), SplitA(5), SplitA(6), SplitA(7), SplitA(8), SplitA(9), SplitA(10))
                 ' DetCount is not reset here, so loading a second file adds to the earlier count.
                 DetCount = DetCount + 1
 

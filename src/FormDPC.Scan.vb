@@ -125,7 +125,7 @@ Partial Public Class FormDPC
                             ' The values are positional and must follow det_table's column order.
                             ' The twelfth value is 2 for an identified tag and SrcFlag (-10) for a
                             ' telemetry candidate.
-                            det_table.Rows.Add(param1, param2, param3, param4, param5, 0, "", extra_1, extra_2, Plot_lat, Plot_lon, 2, "")
+                            det_table.Rows.Add(param1, param2, param3, param4, param5, 0, "", extra_1, extra_2, Plot_lat, Plot_lon, ACT_X1, "")
                             ' Only identified detections set this flag. Telemetry candidates alone
                             ' do not enable saving or display.
                             total_UNK_flag = True
@@ -211,7 +211,7 @@ Partial Public Class FormDPC
                         extra_2 = occur_table.Rows(X)("extra_2")
                         Plot_lat = occur_table.Rows(X)("lat")
                         Plot_lon = occur_table.Rows(X)("lon")
-                        det_table.Rows.Add(param1, param2, param3, param4, param5, 0, "", extra_1, extra_2, Plot_lat, Plot_lon, 2, "")
+                        det_table.Rows.Add(param1, param2, param3, param4, param5, 0, "", extra_1, extra_2, Plot_lat, Plot_lon, ACT_X1, "")
                         IdCount += 1
                         total_UNK_flag = True
                     Else
@@ -275,7 +275,7 @@ Partial Public Class FormDPC
                 Case Else
 
                     '  SrcFlag indicates a logic error
-                    SrcFlag = -1
+                    SrcFlag = LOGERR
 
             End Select
 

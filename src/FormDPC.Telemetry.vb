@@ -140,7 +140,7 @@ Partial Public Class FormDPC
                 mmin = Math.Abs(DateDiff(DateInterval.Minute, d2, d1))
                 ' The chosen neighbour must be less than 1440 minutes (one day) away.
                 If mmin < MAX_MINUTES_TELM Then
-                    pi_row(i)("confidence") = 1
+                    pi_row(i)("confidence") = ACT_TELEM
                     ' The unidentified row takes the neighbour's tag ID, and that tag's Detections
                     ' count is incremented.
                     pi_row(i)("ID") = pi_row(intervalID_post)("ID")
@@ -188,7 +188,7 @@ Partial Public Class FormDPC
                 xmins = Math.Abs(DateDiff(DateInterval.Minute, d0, d1))
                 'PreDet
                 If xmins < MAX_MINUTES_TELM Then
-                    pi_row(i)("confidence") = 1
+                    pi_row(i)("confidence") = ACT_TELEM
                     pi_row(i)("ID") = pi_row(intervalID_pre)("ID")
                     telemetryVal = Int((Val(pi_row(i)("interval")) - 549) / 3)
                     pi_row(i)("telemetry") = telemetryVal
@@ -230,7 +230,7 @@ Partial Public Class FormDPC
                 If xmins > mmin Then
                     ' PostDet
                     If mmin < MAX_MINUTES_TELM Then
-                        pi_row(i)("confidence") = 1
+                        pi_row(i)("confidence") = ACT_TELEM
                         pi_row(i)("ID") = pi_row(intervalID_post)("ID")
                         telemetryVal = Int((Val(pi_row(i)("interval")) - 549) / 3)
                         pi_row(i)("telemetry") = telemetryVal
@@ -266,7 +266,7 @@ Partial Public Class FormDPC
                     End If
                 ElseIf xmins < MAX_MINUTES_TELM Then
                     'PreDet
-                    pi_row(i)("confidence") = 1
+                    pi_row(i)("confidence") = ACT_TELEM
                     pi_row(i)("ID") = pi_row(intervalID_pre)("ID")
                     telemetryVal = Int((Val(pi_row(i)("interval")) - 549) / 3)
                     pi_row(i)("telemetry") = telemetryVal
@@ -360,7 +360,7 @@ Partial Public Class FormDPC
 
 
         If pi < MIN_PI Or pi > MAX_PI Then
-            Return -1
+            Return LOGERR
         End If
 
         ' With the strict comparisons below, adding 1 accepts PIs within interval_tolerance
@@ -387,6 +387,6 @@ Partial Public Class FormDPC
                 End If
             End If
         Next
-        Return -1
+        Return LOGERR
     End Function
 End Class
