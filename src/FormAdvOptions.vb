@@ -22,7 +22,7 @@ Public Class FormAdvOptions
 
     End Sub
 
-    Private Sub HoursSinceIDUpDown_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MinutesSinceIDUpDown.ValueChanged
+    Private Sub MinutesSinceIDUpDown_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MinutesSinceIDUpDown.ValueChanged
 
     End Sub
 

@@ -220,7 +220,7 @@ Partial Public Class FormDPC
         Dim id1 As String, id2 As String
         Dim rcode1 As String, rcode2 As String
         Dim deltaT As Integer
-        Dim lastid As String
+        Dim frequency As String
         Dim count As Integer = 0
         'ConfMinutes  
         Cursor = Cursors.WaitCursor
@@ -254,9 +254,9 @@ Partial Public Class FormDPC
                     Application.DoEvents()
                 End If
                 j = sortview(i).Item("Interval") 'can telemetry be possible 
-                lastid = sortview(i).Item("Frequency") ' frequency from interval
+                frequency = sortview(i).Item("Frequency") ' frequency from interval
                 ' don't use confidence for bare rcode detections
-                If (j > teleMAX Or j < teleMIN) And (lastid <> "03.0") And (lastid <> "01.0") Then
+                If (j > teleMAX Or j < teleMIN) And (frequency <> "03.0") And (frequency <> "01.0") Then
                     ' Once Confidence is no longer 1, the row drops out of this filtered view at
                     ' once; only the rows after it move down one index.
                     sortview(i).Item("Confidence") = ACT_TELEM_ERR ' telemetry or rcode has too small an interval
@@ -400,7 +400,7 @@ Partial Public Class FormDPC
         AboutDPC.Show()
     End Sub
 
-    Private Sub DVGtags_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles DGVtags.CellDoubleClick
+    Private Sub DGVtags_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles DGVtags.CellDoubleClick
         Dim i As Integer = e.RowIndex
         If i > -1 And i < DGVtags.RowCount Then
             Dim idname As String = DGVtags("Name", i).Value
@@ -464,7 +464,7 @@ Partial Public Class FormDPC
     ' Mono raises CellDoubleClick for cells alone, so a double-click on the header row comes here.
     Private Sub DGVtags_MouseDoubleClick(sender As Object, e As MouseEventArgs) Handles DGVtags.MouseDoubleClick
         If DGVtags.HitTest(e.X, e.Y).Type = DataGridViewHitTestType.ColumnHeader Then
-            DVGtags_CellDoubleClick(sender, New DataGridViewCellEventArgs(-1, -1))
+            DGVtags_CellDoubleClick(sender, New DataGridViewCellEventArgs(-1, -1))
         End If
     End Sub
 

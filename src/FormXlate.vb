@@ -53,18 +53,18 @@ Public Class FormXlate
         Dim i As Integer
         Dim newRxid As String = ""
         Dim oldPIstr As String = ""
-        Dim newline As String = ""
+        Dim yearstr As String = ""
         Dim result As DialogResult
         Dim Idstr As String = ""
         Dim IDnum As String = ""
         Dim largeID As String = ""
         Dim XLrxid As String = ""
-        Dim largePI As String = ""
+        Dim newName As String = ""
         Dim remainder As String = ""
         Dim SaveFile As SaveFileDialog
         Dim instring As String
         Dim XLrxidstr As String = ""
-        Dim RspcsStreamReader As System.IO.StreamReader
+        Dim XlateStreamReader As System.IO.StreamReader
         Dim NewFilestream As Object
         Dim ProcStreamReader As System.IO.StreamReader
         Dim tempname As String
@@ -82,20 +82,20 @@ Public Class FormXlate
             Exit Sub
         End If
         Try
-            RspcsStreamReader = My.Computer.FileSystem.OpenTextFileReader(XlateFile)
+            XlateStreamReader = My.Computer.FileSystem.OpenTextFileReader(XlateFile)
         Catch
             MsgBox("XL.File Error")
             Exit Sub
         End Try
         Try
             'for now assume header line with ocurrence, srcrecord info
-            instring = RspcsStreamReader.ReadLine()
+            instring = XlateStreamReader.ReadLine()
             startpos = 1
             endpos = InStr(startpos, instring, ",")
             ' InStr returns 0 when there is no comma, and Nothing for an Integer is 0.
             If endpos = Nothing Then
                 MsgBox("No Translations")
-                RspcsStreamReader.Close()
+                XlateStreamReader.Close()
                 Exit Sub
             End If
             ' The header gives the record type to match (first field) and the value the second
@@ -104,7 +104,7 @@ Public Class FormXlate
             startpos = endpos + 1
             XLrxidstr = Trim(Mid(instring, startpos, Len(instring) - (startpos - 1)))
             Do
-                instring = RspcsStreamReader.ReadLine()
+                instring = XlateStreamReader.ReadLine()
                 ' Blank lines and lines without a comma are skipped, and end of file leaves the
                 ' loop here as well.
                 If instring = "" Then GoTo loopend
@@ -115,17 +115,17 @@ Public Class FormXlate
                 startpos = endpos + 1
                 ' The new name is everything after the first comma, untrimmed, so it may contain
                 ' commas.
-                largePI = Mid(instring, startpos, Len(instring) - (startpos - 1))
+                newName = Mid(instring, startpos, Len(instring) - (startpos - 1))
                 XLarray(NumXlates).oldPI = Val(oldPIstr)
-                XLarray(NumXlates).newName = largePI
+                XLarray(NumXlates).newName = newName
                 NumXlates = NumXlates + 1
 loopend:
             Loop Until instring Is Nothing
-            RspcsStreamReader.Close()
+            XlateStreamReader.Close()
             System.Windows.Forms.Application.DoEvents()
         Catch ex As Exception
             MsgBox("Xlate file error")
-            RspcsStreamReader.Close()
+            XlateStreamReader.Close()
             Exit Sub
         End Try
 
@@ -156,7 +156,7 @@ loopend:
                 ' A field that this record lacks stays empty, not the previous record's value.
                 Idstr = ""
                 IDnum = ""
-                newline = ""
+                yearstr = ""
                 largeID = ""
                 Rxid = ""
                 remainder = ""
@@ -174,7 +174,7 @@ loopend:
                 'add year record
                 endpos = InStr(startpos, instring, ",")
                 If endpos <> Nothing Then
-                    newline = Mid(instring, startpos, endpos - startpos)
+                    yearstr = Mid(instring, startpos, endpos - startpos)
                     startpos = endpos + 1
                 End If
                 'add code record
@@ -212,11 +212,11 @@ loopend:
                         If Val(newRxid) = XLarray(i).oldPI And IDnum = XLrxidstr Then
                             ' The second field is replaced by the new name. The sixth field is
                             ' written back trimmed, and the other fields are kept.
-                            instring = Idstr + "," + XLarray(i).newName + "," + newline + "," + largeID + "," + Rxid + "," + newRxid
+                            instring = Idstr + "," + XLarray(i).newName + "," + yearstr + "," + largeID + "," + Rxid + "," + newRxid
                             If remainder <> "" Then instring = instring + "," + remainder
                             NumXlates2 = NumXlates2 + 1
                             NumXlateslbl.Text = NumXlates2
-                            ListBox1.Items.Add(newline & " :: " & XLarray(i).oldPI & "," & XLarray(i).newName)
+                            ListBox1.Items.Add(yearstr & " :: " & XLarray(i).oldPI & "," & XLarray(i).newName)
                             ' The first matching entry wins, so a repeated code later in the
                             ' translation file is never used.
                             Exit For

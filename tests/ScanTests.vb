@@ -92,7 +92,7 @@ Public Class ScanTests
         Dim tags As DataGridView = Member(main, "DGVtags")
         Dim shown As DataGridView = Member(main, "DGVoccur")
 
-        Run(main, "DVGtags_CellDoubleClick", tags, New DataGridViewCellEventArgs(0, 1))
+        Run(main, "DGVtags_CellDoubleClick", tags, New DataGridViewCellEventArgs(0, 1))
         Assert.Equal({"T2"}, CType(shown.DataSource, DataView).Cast(Of DataRowView).Select(Function(r) r("id")))
 
         Dim header As Rectangle = tags.GetCellDisplayRectangle(0, -1, True)
