@@ -7,7 +7,6 @@ Partial Public Class FormDPC
         Dim data As String = ""
         Dim OFD As OpenFileDialog
         Dim tagline() As String
-        Dim frequency As String = " "
         Dim DialogResult As DialogResult
         Dim tmpTagID, tmpPrefix, tmpTagFreq, firstChar As String
         Dim tmpLoc As String
@@ -174,17 +173,12 @@ Partial Public Class FormDPC
     'sets the file index to process all of the files
     'Load_RX_File is called to process each file
     Public Sub Load_Raw_Data_Files_Click(sender As Object, e As EventArgs) Handles Load_Raw_Files.Click
-        Dim data As String = ""
         Dim fnn As String
         Dim OFD As OpenFileDialog
         Dim DialogResult As DialogResult
         Dim i As Integer
-        Dim su_file_set As Boolean
-        Dim tag_list_set As Boolean
 
         OFD = New OpenFileDialog
-        su_file_set = False
-        tag_list_set = False
 
 
         LabelFilePrefix.Text = "Processing File: "
@@ -204,8 +198,6 @@ Partial Public Class FormDPC
 
 
         last_file_index = 0
-
-        su_file_set = False
 
         For Each fnn In OFD.FileNames
             fn(i) = fnn

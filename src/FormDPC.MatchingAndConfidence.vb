@@ -341,10 +341,8 @@ Partial Public Class FormDPC
         Dim RxlocView As New DataView(RXloc_table)
         Dim RXx As String
         Dim max As Integer = (RxlocView.Count - 1) ' max table entries to thru
-        Dim j1 As Integer
         ' An empty RXloc_table gives max = -1, and matching is skipped.
         If max > -1 Then ' check that Rx locs file has been selected
-            j1 = 0
             ' Changing lat/lon leaves the Date & Time sort key alone, so rows keep their place
             ' while they are updated.
             For i = 0 To sortview.Count - 1 ' check each DT record to pair with Rx name

@@ -35,10 +35,8 @@ Partial Public Class FormDPC
 
         Try
             sw = New System.IO.StreamWriter(SaveFileName)
-            Dim Line As String
             Dim row As DataRow
             Dim SB As New System.Text.StringBuilder
-            Line = ""
 
             For Each row In tag_table.Rows
                 SB = New System.Text.StringBuilder()
@@ -416,7 +414,6 @@ Partial Public Class FormDPC
         'Add data to current opened file
 
         Dim ix, record_count As Integer
-        Dim temp_string1 As String
         Dim AppendFileName As String = ""
         Dim OpenFileDialog1 As New OpenFileDialog
         Dim output_table As New DataView
@@ -471,12 +468,7 @@ Partial Public Class FormDPC
                 sbNEW = New System.Text.StringBuilder()
 
                 For Each col In det_table.Columns()
-                    If col.ColumnName = "Date & Time" Then
-                        temp_string1 = output_table.Item(ix).Item(col.ColumnName)
-                        temp_string2 = temp_string1
-                    Else
-                        temp_string2 = output_table.Item(ix).Item(col.ColumnName)
-                    End If
+                    temp_string2 = output_table.Item(ix).Item(col.ColumnName)
 
                     sbNEW.Append(outline).Append(temp_string2)
                     outline = ","
@@ -575,11 +567,9 @@ Partial Public Class FormDPC
 
         Try
             sw = New System.IO.StreamWriter(SaveFileName)
-            Dim Line As String
             Dim row As DataRow
             Dim SB As New System.Text.StringBuilder
 
-            Line = ""
 
             For Each row In occur_table.Rows
                 SB = New System.Text.StringBuilder()

@@ -10,7 +10,6 @@ Partial Public Class FormDPC
         Dim param5 As String
         Dim extra_1 As String
         Dim extra_2 As String
-        Dim occur_total As Integer = 20
         Dim F_range As Integer
         Dim interval As Integer = 0
         Dim Plot_lat As String

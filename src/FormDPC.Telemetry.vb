@@ -25,8 +25,8 @@ Partial Public Class FormDPC
         Dim linter As Decimal
 
         Dim INEXTmin As Integer
-        Dim mmin As Object = FormAdvOptions.MinutesSinceIDUpDown.Value
-        Dim xmins As Object = mmin
+        Dim mmin As Long
+        Dim xmins As Long
         Dim intervalID_pre As Integer
         Dim frequency_pre As String
         Dim frequency_det As String

@@ -46,7 +46,6 @@ Public Class FormXlate
 
     Private Sub SaveBtn_Click(sender As Object, e As EventArgs) Handles SaveBtn.Click
         Dim XLarray As XLrecord()
-        Dim count As Integer
         Dim startpos As Integer
         Dim endpos As Integer
         Dim NumXlates As Integer
@@ -65,12 +64,11 @@ Public Class FormXlate
         Dim instring As String
         Dim XLrxidstr As String = ""
         Dim XlateStreamReader As System.IO.StreamReader
-        Dim NewFilestream As Object
+        Dim NewFilestream As System.IO.StreamWriter
         Dim ProcStreamReader As System.IO.StreamReader
         Dim tempname As String
         Dim Rxid As String = ""
         Dim NumXlates2 As Integer = 0
-        Dim NumCmpds As Integer = 0
 
         ' Indexes run from 0 to 100000. One more entry throws, and the Catch below reports it as a
         ' translation file error.
@@ -146,7 +144,6 @@ loopend:
         tempname = Path.GetTempFileName
         NewFilestream = New System.IO.StreamWriter(tempname)
         Try
-            count = 0
             Do
                 instring = ProcStreamReader.ReadLine()
                 ' At end of file ReadLine returns Nothing, which equals "" in VB, so this also
@@ -203,7 +200,7 @@ loopend:
                 ' others are copied as they are.
                 If Rxid <> XLrxid Then
                     'for these there are no xlations to do
-                    NewFilestream.writeline(instring)
+                    NewFilestream.WriteLine(instring)
                 Else
                     For i = 0 To NumXlates - 1
                         ' Val turns empty or non-numeric text into 0, so such a sixth field
@@ -228,12 +225,12 @@ loopend:
 lbl06:
             Loop Until instring Is Nothing
             ProcStreamReader.Close()
-            NewFilestream.close()
+            NewFilestream.Close()
 
         Catch
             MsgBox("File Error (2)")
             ProcStreamReader.Close()
-            NewFilestream.close()
+            NewFilestream.Close()
             IO.File.Delete(tempname)
             Exit Sub
         End Try
